@@ -17,7 +17,7 @@ Public Class CLMManageObject
   Protected Shared m_tabelems As New Dictionary(Of String, Object)
 
   Public Overridable Sub Init(ByVal objet As Object)
-    m_privateobjectwrp = Nothing
+    m_privateobjectwrp = objet
   End Sub
 
   Protected Overridable Sub WriteString(ByRef fio As KernFileIO.KernFileIO, ByVal value As String)
@@ -594,10 +594,10 @@ Public Class CLMManageObject
       Dim pY As Integer = jsonDataContent("Y").ToString
       Dim pW As Integer = jsonDataContent("W").ToString
       Dim pH As Integer = jsonDataContent("H").ToString
-      If (jsonDataContent.Contains("URL")) Then
+      If (jsonDataContent.ContainsKey("URL")) Then
         pLink = jsonDataContent("URL").ToString
       End If
-      If jsonDataContent.Contains("OpenNewPage") Then
+      If jsonDataContent.ContainsKey("OpenNewPage") Then
         ' The stored text is converted to Boolean; a value that does not convert throws and ends
         ' the load.
         pOpenNewPage = jsonDataContent("OpenNewPage").ToString
