@@ -484,7 +484,7 @@ Public Class CLMManageObject
     ' with ";" is dropped.
     For i As Integer = 0 To options.Length - 2
       val = options(i)
-      temp = val.Split(":")
+      temp = val.Split(New Char() {":"c}, 2)
       key = temp(0)
       val = temp(1)
       ' Matching keys are removed from the caller's dictionary, so the same map cannot be applied
@@ -523,7 +523,7 @@ Public Class CLMManageObject
     ' including any spaces.
     For i As Integer = 0 To options.Length - 2
       val = options(i)
-      temp = val.Split(":")
+      temp = val.Split(New Char() {":"c}, 2)
       If cssOption = temp(0) Then
         toReturn = temp(1)
         Exit For
