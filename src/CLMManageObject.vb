@@ -123,20 +123,17 @@ Public Class CLMManageObject
   End Sub
 
   Public Function GetPaddingCSSString() As String
-    Dim pool As String = ""
-    Dim result As String = ""
-    Dim result2 As String = ""
-    Dim result1 As String = ""
+    Dim paddingLeftCSS As String = ""
+    Dim paddingTopCSS As String = ""
+    Dim paddingRightCSS As String = ""
+    Dim paddingBottomCSS As String = ""
     Dim dpaddingleft As Integer
     Dim dpaddingtop As Integer
     Dim dpaddingbottom As Integer
     Dim dpaddingright As Integer
     GetPadding(dpaddingleft, dpaddingtop, dpaddingright, dpaddingbottom)
-    result = ""
-    result2 = ""
-    result1 = ""
-    result = "padding-top:" & dpaddingtop & "px;"
-    result1 = "padding-bottom:" & dpaddingbottom & "px;"
+    paddingTopCSS = "padding-top:" & dpaddingtop & "px;"
+    paddingBottomCSS = "padding-bottom:" & dpaddingbottom & "px;"
 
     ' Any nonzero value counts as full width.
     If Me.m_privateobjectwrp.IsFullWidth <> 0 Then
@@ -149,15 +146,15 @@ Public Class CLMManageObject
       ' In full width, left and right padding become percentages of the width plus both side
       ' margins. For example, w 960 with margins 20 and 20 gives 1000, so padding 50 becomes 5%.
       ' CInt rounds to the nearest integer, with halves going to the even one.
-      Dim totalraw As Object = m_privateobjectwrp.w + dmarginleft + dmarginright
-      pool = "padding-left:" & CInt((dpaddingleft * 100) / totalraw) & "%;"
-      result2 = "padding-right:" & CInt((dpaddingright * 100) / totalraw) & "%;"
+      Dim totalWidth As Object = m_privateobjectwrp.w + dmarginleft + dmarginright
+      paddingLeftCSS = "padding-left:" & CInt((dpaddingleft * 100) / totalWidth) & "%;"
+      paddingRightCSS = "padding-right:" & CInt((dpaddingright * 100) / totalWidth) & "%;"
     Else
-      pool = "padding-left:" & dpaddingleft & "px;"
-      result2 = "padding-right:" & dpaddingright & "px;"
+      paddingLeftCSS = "padding-left:" & dpaddingleft & "px;"
+      paddingRightCSS = "padding-right:" & dpaddingright & "px;"
     End If
     ' Declarations come out in the order left, top, right, bottom.
-    Return pool & result & result2 & result1
+    Return paddingLeftCSS & paddingTopCSS & paddingRightCSS & paddingBottomCSS
   End Function
 
   Public Overridable Function WindowsMessage(ByVal msg As Integer, ByVal wparam As Integer, ByVal lparam As Integer, ByRef retval As Integer) As Boolean
