@@ -21,7 +21,6 @@ Public Class CLMManageObject
   End Sub
 
   Protected Overridable Sub WriteString(ByRef fio As KernFileIO.KernFileIO, ByVal value As String)
-    Dim temp As String = ""
     Dim bloc As Integer = 4096 ' buffer de 4096 caractères
     ' A value of exactly 4096 characters is written as one plain string. Any other length,
     ' including empty, is framed by #begin# and #end# in chunks of up to 4096. For example, 10000
@@ -34,8 +33,7 @@ Public Class CLMManageObject
       Dim i As Integer = 0
       While i < value.Count
         Dim nb As Integer = If((i + bloc) > value.Count, value.Count - i, bloc)
-        temp = value.Substring(i, nb)
-        fio.WriteString(temp)
+        fio.WriteString(value.Substring(i, nb))
         i += bloc
       End While
       fio.WriteString("#end#")
@@ -202,7 +200,7 @@ Public Class CLMManageObject
     ' empty div with the element id is written as a placeholder.
     If strFrameStart.Count > 0 Then
       fio.WriteString("<div id='" & userid & "'>")
-      fio.WriteString("  " & strFrameStart & Convert.ToString(vbCr & vbLf & "  ") & strFrameEnd)
+      fio.WriteString("  " & strFrameStart & vbCr & vbLf & "  " & strFrameEnd)
       fio.WriteString("</div>")
     Else
       fio.WriteString("<div id='" & userid & "'></div>")
@@ -573,8 +571,7 @@ Public Class CLMManageObject
     ' Any read or parse failure is swallowed, so a bad property bag leaves the element as it was.
     Try
       fio.LoadStringW(content)
-      Dim jsonDataContent As New JsonData()
-      jsonDataContent = JsonMapper.ToObject(content)
+      Dim jsonDataContent As JsonData = JsonMapper.ToObject(content)
       ApplyPropertyBagToObject(jsonDataContent)
     Catch
     End Try
